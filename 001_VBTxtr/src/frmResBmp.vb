@@ -1,0 +1,4 @@
+Partial Friend Class frmResBmp
+	Inherits System.Windows.Forms.Form
+	
+End Class
