@@ -1,4 +1,5 @@
 using System;
+using System.Collections;
 using System.Runtime.InteropServices;
 
 namespace ZenviTor
@@ -23,6 +24,24 @@ namespace ZenviTor
         tsReject = -1000,	/* tsReject = -1000; */
         // then some good ones
         tsOK = 0,	/* tsOK = 0; */
+
+        NetTextractSuccess_No = tsOK,
+        NetTextractSuccess_Canceled = tsReject,
+        NetTextractSuccess_ArgumentError = tsBadArgs,
+        NetTextractSuccess_InvalidBmpFile = tsBadBitmap,
+        NetTextractSuccess_OutOfWindow = tsOutOfWindow,
+        NetTextractSuccess_IniNotFound = tsIniNotFound,
+        NetTextractSuccess_BaseNotFound = tsBaseNotFound,
+        NetTextractSuccess_BitmapNotFound = tsBitmapNotFound,
+        NetTextractSuccess_FakeResNotFound = tsFakeResNotFound,
+        NetTextractSuccess_InitError = tsInitFailed,
+        NetTextractSuccess_TermError = tsTermFailed,
+        NetTextractSuccess_InternalLogicError = tsCrash,
+        // A file that can't be opened, created, read or written.
+        NetTextractSuccess_FileOpenError = -1001,
+        NetTextractSuccess_FileCreateError = -1002,
+        NetTextractSuccess_FileReadError = -1003,
+        NetTextractSuccess_FileWriteError = -1004,
     }
 
     public enum NetTextractDestFormat
@@ -35,6 +54,16 @@ namespace ZenviTor
         dfSpace = 0x0400, /* $0400; */ /* Handle spaces as individual items. */
         dfEol = 0x0200, /* $0200; */ /* Handle Eol as individual item. */
         dfBol = 0x0100, /* $0100; */ /* Handle Bol as individual item. if Eol is handled individually. */
+
+        NetTextractDestFormat_Nothing = 0,
+        NetTextractDestFormat_BOL = dfBol,
+        NetTextractDestFormat_EOL = dfEol,
+        NetTextractDestFormat_Space = dfSpace,
+        NetTextractDestFormat_Char = dfChar,
+        NetTextractDestFormat_Font = dfFont,
+        NetTextractDestFormat_CharHex = dfCharHex,
+        NetTextractDestFormat_CharFont = dfCharFont,
+        NetTextractDestFormat_CharColor = dfCharColor,
     }
 
     public enum NetTextractItemType
@@ -44,6 +73,10 @@ namespace ZenviTor
         itLineStart = 2,
         itLineTerm = 3,
         itFont = 4,
+
+        NetTextractItemType_BOL = itLineStart,
+        NetTextractItemType_Space = itSpace,
+        NetTextractItemType_EOL = itLineTerm,
     }
 
     /// <summary>
@@ -60,14 +93,14 @@ namespace ZenviTor
         /// </summary>
         public unsafe NetTextract()
         {
-            /* Allocate Source of SHORT mode size. */
-            TextractSource* t = (TextractSource*)Marshal.AllocHGlobal(32 + 1).ToPointer();
+            /* Allocate one Source record. */
+            TextractSource* t = (TextractSource*)Marshal.AllocHGlobal(sizeof(TextractSource)).ToPointer();
 
             // When allocation yields null, src stays null and every SetSource call will then
             // dereference null.
             if (t != null)
             {
-                t->Hwnd = 0;
+                t->Hwnd = null;
                 t->ScrollableHwnd = 0;
                 t->DataFromDesktopWindow = false;
                 t->MinLeft = 0;
@@ -76,6 +109,7 @@ namespace ZenviTor
                 t->Bottom = 0;
                 // Short mode stays off until SetSourceScrollWnd turns it on.
                 t->ScrollableShortMode = false; //Supress long mode 
+                t->BmpFile = null;
 
                 src = (TextractSource*)t;
                 // The record is a single source with no chained successor.
@@ -121,6 +155,105 @@ namespace ZenviTor
         public unsafe void SetSourceFindLargestWindow()
         {
             Textract5c.TextractSourceLargestWnd(src);
+        }
+
+        public unsafe void SetSourceBmpFile(string file)
+        {
+            Textract5c.TextractSourceBmpFile(src, file);
+        }
+
+        public unsafe void SetSourceTopWnd(string className, string caption)
+        {
+            Textract5c.TextractSourceTopWnd(src, className, caption);
+        }
+
+        public unsafe void SetSourceDeepWnd(string className, string caption)
+        {
+            Textract5c.TextractSourceDeepWnd(src, className, caption);
+        }
+
+        /* The engine's dump formats; the NetTextractDestFormat flags are OR-ed into them. */
+        private const int dfText = 0, dfRtf = 1, dfVerbose = 2, dfBinary = 3;
+
+        public NetTextractSuccess CaptureText(ref string text)
+        {
+            return CaptureString(dfText, ref text);
+        }
+
+        public NetTextractSuccess CaptureRtf(ref string text)
+        {
+            return CaptureString(dfRtf, ref text);
+        }
+
+        public NetTextractSuccess CaptureVerbose(ref string text, NetTextractDestFormat format)
+        {
+            return CaptureString(dfVerbose | (int)format, ref text);
+        }
+
+        /// <summary>
+        /// Each native item is copied into a NetTextractItem, in the engine's order.
+        /// </summary>
+        public unsafe NetTextractSuccess CaptureBinary(ref ArrayList items, NetTextractDestFormat format)
+        {
+            IntPtr result;
+            int length;
+            int code = Textract5c.TextractCapture(src, dfBinary | (int)format, null, out result, out length);
+
+            if (code == 0)
+            {
+                items = new ArrayList();
+                TextractItem* item = (TextractItem*)result.ToPointer();
+                for (int i = 0; i < length / sizeof(TextractItem); i++)
+                {
+                    items.Add(new NetTextractItem(item + i));
+                }
+                Textract5c.TextractFree(result);
+            }
+            return (NetTextractSuccess)code;
+        }
+
+        public NetTextractSuccess CaptureTextToFile(string file)
+        {
+            return CaptureFile(dfText, file);
+        }
+
+        public NetTextractSuccess CaptureRtfToFile(string file)
+        {
+            return CaptureFile(dfRtf, file);
+        }
+
+        public NetTextractSuccess CaptureVerboseToFile(string file, NetTextractDestFormat format)
+        {
+            return CaptureFile(dfVerbose | (int)format, file);
+        }
+
+        /// <summary>
+        /// The file holds the engine's item records one after another.
+        /// </summary>
+        public NetTextractSuccess CaptureBinaryToFile(string file, NetTextractDestFormat format)
+        {
+            return CaptureFile(dfBinary | (int)format, file);
+        }
+
+        private unsafe NetTextractSuccess CaptureString(int format, ref string text)
+        {
+            IntPtr result;
+            int length;
+            int code = Textract5c.TextractCapture(src, format, null, out result, out length);
+
+            if (code == 0)
+            {
+                text = Marshal.PtrToStringAnsi(result, length);
+                Textract5c.TextractFree(result);
+            }
+            return (NetTextractSuccess)code;
+        }
+
+        private unsafe NetTextractSuccess CaptureFile(int format, string file)
+        {
+            IntPtr result;
+            int length;
+            return (NetTextractSuccess)Textract5c.TextractCapture(src, format, file, out result, out length);
         }
 
         /// <summary>
