@@ -11,11 +11,11 @@ namespace ZenviTor.Tests
     /// <summary>
     /// Each test points the engine stand-in at a folder of its own and at the sample screen.
     /// </summary>
-    public class EngineTests : IDisposable
+    public abstract class EngineFolder : IDisposable
     {
-        private readonly string dir = Path.Combine(Path.GetTempPath(), "zenvitor-" + Guid.NewGuid().ToString("N"));
+        protected readonly string dir = Path.Combine(Path.GetTempPath(), "zenvitor-" + Guid.NewGuid().ToString("N"));
 
-        public EngineTests()
+        protected EngineFolder()
         {
             Directory.CreateDirectory(dir);
             Environment.SetEnvironmentVariable("TEXTRACT_DIR", dir);
@@ -28,7 +28,10 @@ namespace ZenviTor.Tests
             NetTextract.Term();
             Directory.Delete(dir, true);
         }
+    }
 
+    public class EngineTests : EngineFolder
+    {
         private static string Text(NetTextract source, NetTextractSuccess expected = NetTextractSuccess.tsOK)
         {
             string text = string.Empty;
