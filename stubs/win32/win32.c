@@ -3,6 +3,8 @@
  * Windows DLLs can't be had here. Built into libwin32.so and reached through each program's dllmap.
  */
 #include <spawn.h>
+#include <stdint.h>
+#include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
 #include <sys/stat.h>
@@ -81,4 +83,66 @@ unsigned int WinExec(const char *cmdLine, unsigned int cmdShow)
     started = posix_spawn(&pid, program, NULL, NULL, argv, environ) == 0;
     free(line);
     return started ? 33 : 0;
+}
+
+/* KERNEL32's lstrlenA: the characters before the terminator. */
+int lstrlenA(const char *s)
+{
+    return s ? (int)strlen(s) : 0;
+}
+
+/* comdlg32's OPENFILENAME, as ComDlg.vb lays it out (32-bit handles, string pointers). */
+typedef struct OPENFILENAME {
+    int32_t lStructSize, hwndOwner, hInstance;
+    char *lpstrFilter, *lpstrCustomFilter;
+    int32_t nMaxCustFilter, nFilterIndex;
+    char *lpstrFile;
+    int32_t nMaxFile;
+    char *lpstrFileTitle;
+    int32_t nMaxFileTitle;
+    char *lpstrInitialDir, *lpstrTitle;
+    int32_t nFlags;
+    int16_t nFileOffset, nFileExtension;
+    char *lpstrDefExt;
+    int32_t lCustData, lpfnHook, lpTemplateName;
+} OPENFILENAME;
+
+/*
+ * comdlg32's GetOpenFileNameA has no dialog here: it writes its title to the terminal and reads
+ * the chosen path from standard input, one line, byte by byte so that nothing past it is taken.
+ * An empty line or the end of input is a cancel.
+ */
+int GetOpenFileNameA(OPENFILENAME *ofn)
+{
+    char path[4096];
+    size_t n = 0;
+    const char *title;
+    printf("%s: ", ofn->lpstrTitle && *ofn->lpstrTitle ? ofn->lpstrTitle : "Open");
+    fflush(stdout);
+    while (n < sizeof path - 1 && read(0, path + n, 1) == 1 && path[n] != '\n')
+        n++;
+    while (n > 0 && path[n - 1] == '\r')
+        n--;
+    path[n] = 0;
+    if (n == 0 || !ofn->lpstrFile || ofn->nMaxFile <= 0)
+        return 0;
+    snprintf(ofn->lpstrFile, (size_t)ofn->nMaxFile, "%s", path);
+    title = strrchr(path, '/') ? strrchr(path, '/') + 1 : path;
+    if (ofn->lpstrFileTitle && ofn->nMaxFileTitle > 0)
+        snprintf(ofn->lpstrFileTitle, (size_t)ofn->nMaxFileTitle, "%s", title);
+    return 1;
+}
+
+static int32_t foreground;
+
+/* user32's SetForegroundWindow keeps the window it is given; GetForegroundWindow gives it back. */
+int32_t SetForegroundWindow(int32_t hwnd)
+{
+    foreground = hwnd;
+    return 1;
+}
+
+int32_t GetForegroundWindow(void)
+{
+    return foreground;
 }
