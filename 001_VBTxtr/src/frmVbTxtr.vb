@@ -442,16 +442,16 @@ ErrHandler:
     Private Sub Text_Rect_Set(ByRef IsEnabled As Boolean, ByRef Color As Integer)
         '=========================================================================
         Text_AX.Enabled = IsEnabled
-        Text_AX.BackColor = System.Drawing.ColorTranslator.FromOle(Color)
+        Text_AX.BackColor = FromOle(Color)
 
         Text_AY.Enabled = IsEnabled
-        Text_AY.BackColor = System.Drawing.ColorTranslator.FromOle(Color)
+        Text_AY.BackColor = FromOle(Color)
 
         Text_BX.Enabled = IsEnabled
-        Text_BX.BackColor = System.Drawing.ColorTranslator.FromOle(Color)
+        Text_BX.BackColor = FromOle(Color)
 
         Text_BY.Enabled = IsEnabled
-        Text_BY.BackColor = System.Drawing.ColorTranslator.FromOle(Color)
+        Text_BY.BackColor = FromOle(Color)
     End Sub
 
     '=========================================================================
@@ -461,13 +461,13 @@ ErrHandler:
     Private Sub Text_Wnd_Set(ByRef IsEnabled As Boolean, ByRef Color As Integer)
         '=========================================================================
         Text_Handle.Enabled = IsEnabled
-        Text_Handle.BackColor = System.Drawing.ColorTranslator.FromOle(Color)
+        Text_Handle.BackColor = FromOle(Color)
 
         Text_Caption.Enabled = IsEnabled
-        Text_Caption.BackColor = System.Drawing.ColorTranslator.FromOle(Color)
+        Text_Caption.BackColor = FromOle(Color)
 
         Text_Class.Enabled = IsEnabled
-        Text_Class.BackColor = System.Drawing.ColorTranslator.FromOle(Color)
+        Text_Class.BackColor = FromOle(Color)
     End Sub
 
     Private Sub Option1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option1.CheckedChanged
@@ -479,10 +479,10 @@ ErrHandler:
             ' current system colors. &H80000005 is the window background.
             Text_Rect_Set(True, &H80000005)
             Text_FileIn.Enabled = False
-            Text_FileIn.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000B)
+            Text_FileIn.BackColor = FromOle(&H8000000B)
             But_Browse.Enabled = False
             Combo1.Enabled = False
-            Combo1.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000B)
+            Combo1.BackColor = FromOle(&H8000000B)
 
             Text_Wnd_Set(False, &H8000000B)
         End If
@@ -491,12 +491,12 @@ ErrHandler:
     Private Sub Option2_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option2.CheckedChanged
         If eventSender.Checked Then
             Text_FileIn.Enabled = True
-            Text_FileIn.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+            Text_FileIn.BackColor = FromOle(&H80000005)
 
             Text_Rect_Set(False, &H8000000B)
             But_Browse.Enabled = True
             Combo1.Enabled = False
-            Combo1.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000B)
+            Combo1.BackColor = FromOle(&H8000000B)
 
             Text_Wnd_Set(False, &H8000000B)
         End If
@@ -506,11 +506,11 @@ ErrHandler:
     Private Sub Option3_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option3.CheckedChanged
         If eventSender.Checked Then
             Combo1.Enabled = True
-            Combo1.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+            Combo1.BackColor = FromOle(&H80000005)
 
             Text_Wnd_Set(True, &H80000005)
             Text_FileIn.Enabled = False
-            Text_FileIn.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000B)
+            Text_FileIn.BackColor = FromOle(&H8000000B)
 
             Text_Rect_Set(False, &H8000000B)
             But_Browse.Enabled = False
@@ -523,14 +523,14 @@ ErrHandler:
     Private Sub Option4_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option4.CheckedChanged
         If eventSender.Checked Then
             Text_FileOut.Enabled = False
-            Text_FileOut.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000B)
+            Text_FileOut.BackColor = FromOle(&H8000000B)
         End If
     End Sub
 
     Private Sub Option5_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option5.CheckedChanged
         If eventSender.Checked Then
             Text_FileOut.Enabled = True
-            Text_FileOut.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+            Text_FileOut.BackColor = FromOle(&H80000005)
         End If
     End Sub
 

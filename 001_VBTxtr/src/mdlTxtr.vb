@@ -63,4 +63,19 @@ Module mdlTxtr
     ''' </summary>
     Public Declare Function SetForegroundWindow Lib "user32" (ByVal Hwnd As Integer) As Integer
 
+    '*------------------------------------------------------------------------------------*
+    '* FromOle - an OLE colour as Windows reads it. Mono's ColorTranslator.FromOle reads a
+    '*           system colour (&H800000xx) as a plain RGB value, near black.
+    '*------------------------------------------------------------------------------------*
+    Public Function FromOle(ByVal OleColor As Integer) As System.Drawing.Color
+        Select Case OleColor
+            Case &H80000005
+                Return System.Drawing.SystemColors.Window
+            Case &H8000000B
+                Return System.Drawing.SystemColors.InactiveBorder
+            Case Else
+                Return System.Drawing.ColorTranslator.FromOle(OleColor)
+        End Select
+    End Function
+
 End Module

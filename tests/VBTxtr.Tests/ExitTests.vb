@@ -9,18 +9,35 @@ Public Class ExitTests
         Return Process.Start(New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
     End Function
 
+    Private Shared Function Windows() As String()
+        Return Run("xdotool", "search --name ""VB.NET Textract Sample""").StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
     <Fact>
     Public Sub ExitEndsTheProgram()
-        Using running As Process = Run("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VBTxtr.exe") & """")
-            Dim search As Process = Run("xdotool", "search --sync --name ""VB.NET Textract Sample""")
-            Dim window As String = search.StandardOutput.ReadLine()
-            ' But_Exit lies at 344, 24 in the window, 73 by 25; the window may not take clicks yet.
-            For i As Integer = 1 To 20
-                Run("xdotool", "mousemove --window " & window & " 380 30 click 1").WaitForExit()
-                If running.WaitForExit(1000) Then Exit For
-            Next
-            Assert.True(running.HasExited)
-            Assert.Equal(0, running.ExitCode)
-        End Using
+        ' This process's own forms may still hold windows of that name.
+        Dim before() As String = Windows()
+        Dim window As String = Nothing
+        ' Now and then the X server refuses a new program its display; that start is tried again.
+        For attempt As Integer = 1 To 3
+            Using running As Process = Run("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VBTxtr.exe") & """")
+                ' But_Exit lies at 344, 24 in the window, 73 by 25; the window may not take clicks yet.
+                For i As Integer = 1 To 40
+                    window = Windows().Except(before).FirstOrDefault()
+                    If window IsNot Nothing Then
+                        Run("xdotool", "windowraise " & window & " mousemove --window " & window & " 380 30 click 1").WaitForExit()
+                    End If
+                    If running.WaitForExit(500) Then Exit For
+                Next
+                Dim ended As Boolean = running.HasExited
+                If Not ended Then running.Kill()
+                If window IsNot Nothing OrElse Not ended OrElse running.ExitCode = 0 Then
+                    Assert.True(ended)
+                    Assert.Equal(0, running.ExitCode)
+                    Return
+                End If
+            End Using
+        Next
+        Assert.NotNull(window)
     End Sub
 End Class

@@ -11,6 +11,7 @@ Public Class FrmVbTxtrTests
         Assert.Equal("Desktop", Form.Combo1.Text)
         Assert.Equal("Text", Form.Combo2.Text)
         Assert.True(Form.Text_AX.Enabled)
+        Assert.Equal(Drawing.SystemColors.Window, Form.Text_AX.BackColor)
         Assert.False(Form.Text_FileIn.Enabled)
         Assert.False(Form.Check_Bol.Enabled)
         Assert.False(Form.Text_FileOut.Enabled)
