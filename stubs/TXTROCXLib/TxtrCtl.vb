@@ -58,52 +58,43 @@ Public Class TxtrCtlClass
     End Sub
 
     Public Sub ReadScreen(ByVal Left As Integer, ByVal Top As Integer, ByVal Right As Integer, ByVal Bottom As Integer) Implements TxtrCtl.ReadScreen
-        Dim source As New NetTextract()
-        source.SetSourceRect(Left, Top, Right, Bottom)
-        Capture(source)
+        Read(Sub(source) source.SetSourceRect(Left, Top, Right, Bottom))
     End Sub
 
     Public Sub ReadFile(ByVal FileName As String) Implements TxtrCtl.ReadFile
-        Dim source As New NetTextract()
-        source.SetSourceBmpFile(FileName)
-        Capture(source)
+        Read(Sub(source) source.SetSourceBmpFile(FileName))
     End Sub
 
     Public Sub ReadWindow(ByVal Hwnd As Integer) Implements TxtrCtl.ReadWindow
-        Dim source As New NetTextract()
         If Scrolling Then
-            source.SetSourceScrollWnd(New IntPtr(Hwnd))
+            Read(Sub(source) source.SetSourceScrollWnd(New IntPtr(Hwnd)))
         Else
-            source.SetSourceWnd(New IntPtr(Hwnd))
+            Read(Sub(source) source.SetSourceWnd(New IntPtr(Hwnd)))
         End If
-        Capture(source)
     End Sub
 
     Public Sub ReadDesktopWindow() Implements TxtrCtl.ReadDesktopWindow
-        Dim source As New NetTextract()
-        source.SetSourceDesktopWnd()
-        Capture(source)
+        Read(Sub(source) source.SetSourceDesktopWnd())
     End Sub
 
     Public Sub ReadLargestWindow() Implements TxtrCtl.ReadLargestWindow
-        Dim source As New NetTextract()
-        source.SetSourceFindLargestWindow()
-        Capture(source)
+        Read(Sub(source) source.SetSourceFindLargestWindow())
     End Sub
 
     Public Sub ReadTopWindow(ByVal ClassName As String, ByVal Caption As String) Implements TxtrCtl.ReadTopWindow
-        Dim source As New NetTextract()
-        source.SetSourceTopWnd(ClassName, Caption)
-        Capture(source)
+        Read(Sub(source) source.SetSourceTopWnd(ClassName, Caption))
     End Sub
 
     Public Sub ReadDeepWindow(ByVal ClassName As String, ByVal Caption As String) Implements TxtrCtl.ReadDeepWindow
-        Dim source As New NetTextract()
-        source.SetSourceDeepWnd(ClassName, Caption)
-        Capture(source)
+        Read(Sub(source) source.SetSourceDeepWnd(ClassName, Caption))
     End Sub
 
-    Private Sub Capture(ByVal source As NetTextract)
+    ''' <summary>
+    ''' Sets the source of a new NetTextract, then captures it as TextType, Flags and Dest say.
+    ''' </summary>
+    Private Sub Read(ByVal setSource As Action(Of NetTextract))
+        Dim source As New NetTextract()
+        setSource(source)
         Dim format As NetTextractDestFormat = CType(Flags And &HFF00, NetTextractDestFormat)
         Dim toFile As Boolean = Dest <> "" And TextType <> 4
         Dim result As String = ""
