@@ -21,11 +21,13 @@ Public Class ExitTests
         ' Now and then the X server refuses a new program its display; that start is tried again.
         For attempt As Integer = 1 To 3
             Using running As Process = Run("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VBTxtr.exe") & """")
-                ' But_Exit lies at 344, 24 in the window, 73 by 25; the window may not take clicks yet.
+                ' But_Exit's middle lies at 380, 36 of the 447 by 440 that the form is designed at; the form
+                ' is scaled to its font, and may not take clicks yet.
                 For i As Integer = 1 To 40
                     window = Windows().Except(before).FirstOrDefault()
                     If window IsNot Nothing Then
-                        Run("xdotool", "windowraise " & window & " mousemove --window " & window & " 380 30 click 1").WaitForExit()
+                        Dim size() As String = Run("xdotool", "getwindowgeometry " & window).StandardOutput.ReadToEnd().Split({"Geometry: "}, StringSplitOptions.None)(1).Trim().Split("x"c)
+                        Run("xdotool", "windowraise " & window & " mousemove --window " & window & " " & CInt(380 * CInt(size(0)) / 447) & " " & CInt(36 * CInt(size(1)) / 440) & " click 1").WaitForExit()
                     End If
                     If running.WaitForExit(500) Then Exit For
                 Next
