@@ -10,7 +10,7 @@ Public Class ExitTests
     End Function
 
     Private Shared Function Windows() As String()
-        Return Run("xdotool", "search --name ""VB.NET Textract Sample""").StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Return Run("xdotool", "search --onlyvisible --name ""VB.NET Textract Sample""").StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     <Fact>
