@@ -25,8 +25,10 @@ Public Class ExitTests
                 ' is scaled to its font, and may not take clicks yet.
                 For i As Integer = 1 To 40
                     window = Windows().Except(before).FirstOrDefault()
-                    If window IsNot Nothing Then
-                        Dim size() As String = Run("xdotool", "getwindowgeometry " & window).StandardOutput.ReadToEnd().Split({"Geometry: "}, StringSplitOptions.None)(1).Trim().Split("x"c)
+                    ' A window that is just closing has no geometry left to read.
+                    Dim geometry() As String = If(window Is Nothing, {}, Run("xdotool", "getwindowgeometry " & window).StandardOutput.ReadToEnd().Split({"Geometry: "}, StringSplitOptions.None))
+                    If geometry.Length > 1 Then
+                        Dim size() As String = geometry(1).Trim().Split("x"c)
                         Run("xdotool", "windowraise " & window & " mousemove --window " & window & " " & CInt(380 * CInt(size(0)) / 447) & " " & CInt(36 * CInt(size(1)) / 440) & " click 1").WaitForExit()
                     End If
                     If running.WaitForExit(500) Then Exit For
