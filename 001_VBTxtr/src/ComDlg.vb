@@ -121,7 +121,7 @@ Module ComDlg
 		Dim b As Object
 		
 		' The dialog checks this size against the structure layout it expects.
-		ofn.lStructSize = Len(ofn)
+		ofn.lStructSize = System.Runtime.InteropServices.Marshal.SizeOf(ofn)
 		
 		'Remove the hook and template values from the flags
 		ofn.nFlags = Flags And (Not (EOpenFile.OFN_ENABLEHOOK Or EOpenFile.OFN_ENABLETEMPLATE))

@@ -41,11 +41,15 @@ Friend Class frmVbTxtr
 	'Button commands
 	'=========================================================================
 	Private Sub But_Browse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles But_Browse.Click
+		Dim OldImage As System.Drawing.Image
 		On Error GoTo error_Renamed
 
 		If ComDlg.VBGetOpenFileName(BitmapFileName, "", "Bitmap Files (*.bmp)|*.bmp|All (*.*)|*.*||", 1, "", "Open bitmap file", "bmp", -1, 528384) Then
-			' Image.FromFile keeps the bitmap file open for as long as the image exists.
-			frmSrcBmp.Picture1.Image = System.Drawing.Image.FromFile(BitmapFileName)
+			' The image is read from a copy in memory, so the bitmap file is not kept open; the
+			' image it replaces is disposed.
+			OldImage = frmSrcBmp.Picture1.Image
+			frmSrcBmp.Picture1.Image = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(BitmapFileName)))
+			If Not OldImage Is Nothing Then OldImage.Dispose()
 			Text_FileIn.Text = BitmapFileName
 			frmSrcBmp.Text = "Source Bitmap file " & BitmapFileName
 			frmSrcBmp.Show()
@@ -257,6 +261,7 @@ ErrHandler:
         Dim rc As Integer
         Dim OldHWnd As Integer
         Dim L As Integer
+        Dim OldImage As System.Drawing.Image
 
         On Error GoTo ErrHandler
 
@@ -339,26 +344,25 @@ ErrHandler:
                 TxtrCtl1.ReadDesktopWindow()
 
             Case "Bitmap"
-                ' BitmapFileName is set only by the Browse dialog. Text typed into Text_FileIn
-                ' passes the empty check above but is not the file that gets read.
-                TxtrCtl1.ReadFile(BitmapFileName)
+                ' Browse puts its file into Text_FileIn, where a path may also be typed.
+                TxtrCtl1.ReadFile(Text_FileIn.Text)
 
             Case "Rect"
                 'we use rectangle from the text fields
                 If GetInt(Text_AX.Text, BX) Then
-                    Exit Sub
+                    GoTo Done
                 End If
 
                 If GetInt(Text_AY.Text, BY) Then
-                    Exit Sub
+                    GoTo Done
                 End If
 
                 If GetInt(Text_BX.Text, TX) Then
-                    Exit Sub
+                    GoTo Done
                 End If
 
                 If GetInt(Text_BY.Text, TY) Then
-                    Exit Sub
+                    GoTo Done
                 End If
 
                 ' BX and BY hold the AX/AY corner, and TX and TY hold the BX/BY corner. With the
@@ -371,7 +375,7 @@ ErrHandler:
         Select Case Combo2.SelectedIndex
 
             ' Text, Rtf and Verbose open in write.exe. Binary (3) shows nothing. For Bmp with
-            ' Memory chosen, Dest is "", so FromFile raises and the handler reports the error.
+            ' Memory chosen, Dest is "", so reading it raises and the handler reports the error.
             Case 0, 1, 2
                 '=========================================================================
                 If Option4.Checked Then
@@ -402,10 +406,15 @@ ErrHandler:
                 '=========================================================================
                 'Output format is bmp
                 'Show result bitmap
-                frmResBmp.Picture2.Image = System.Drawing.Image.FromFile(TxtrCtl1.Dest)
+                ' The image is read from a copy in memory, so the result file stays free for the
+                ' next recognition; the image it replaces is disposed.
+                OldImage = frmResBmp.Picture2.Image
+                frmResBmp.Picture2.Image = System.Drawing.Image.FromStream(New MemoryStream(File.ReadAllBytes(TxtrCtl1.Dest)))
+                If Not OldImage Is Nothing Then OldImage.Dispose()
                 frmResBmp.Show()
         End Select
 
+Done:
         TxtrCtl1.Term() ' Terminate User OCX
 
         EndWait()

@@ -172,6 +172,7 @@ namespace ScenarioTestNET
 			{
 				textScenFile.Text = dlg.FileName;
 			}
+			dlg.Dispose();
 
 		}
 

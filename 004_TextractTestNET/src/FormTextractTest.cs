@@ -1081,12 +1081,9 @@ public class FormTextractTest : System.Windows.Forms.Form
                                         strFilePath, System.IO.FileMode.Create,
                                         System.IO.FileAccess.Write);
 
-        for (int i = 0; i < strRes.Length; ++i)
-        {
-            // One byte is written per character, and the cast keeps the low 8 bits, so U+00E9
-            // becomes 0xE9 and U+0410 becomes 0x10.
-            file.WriteByte((byte)strRes[i]);
-        }
+        // The text is written as UTF-8, so that no character loses its high bits.
+        byte[] bytes = System.Text.Encoding.UTF8.GetBytes(strRes);
+        file.Write(bytes, 0, bytes.Length);
         file.Close();
 
         DisplayFileResult(strFilePath);
@@ -1109,13 +1106,14 @@ public class FormTextractTest : System.Windows.Forms.Form
         {
             NetTextractItem item = (NetTextractItem)items[k];
 
-            // Only BOL, Space and EOL items reach the file. Items of any other type are passed
-            // over without writing anything.
+            // Only Char, BOL, Space and EOL items reach the file. Items of any other type are
+            // passed over without writing anything.
             switch (item.Type)
             {
+            case NetTextractItemType.itChar:
             case NetTextractItemType.NetTextractItemType_BOL:
             case NetTextractItemType.NetTextractItemType_Space:
-                // A BOL or Space item whose Ch is 0 adds nothing to the file.
+                // A Char, BOL or Space item whose Ch is 0 adds nothing to the file.
                 if (0 == item.Ch)
                 {
                     break;

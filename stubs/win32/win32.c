@@ -110,13 +110,15 @@ typedef struct OPENFILENAME {
 /*
  * comdlg32's GetOpenFileNameA has no dialog here: it writes its title to the terminal and reads
  * the chosen path from standard input, one line, byte by byte so that nothing past it is taken.
- * An empty line or the end of input is a cancel.
+ * An empty line or the end of input is a cancel; a structure of another size is refused.
  */
 int GetOpenFileNameA(OPENFILENAME *ofn)
 {
     char path[4096];
     size_t n = 0;
     const char *title;
+    if (ofn->lStructSize != (int32_t)sizeof *ofn)
+        return 0; /* CDERR_STRUCTSIZE */
     printf("%s: ", ofn->lpstrTitle && *ofn->lpstrTitle ? ofn->lpstrTitle : "Open");
     fflush(stdout);
     while (n < sizeof path - 1 && read(0, path + n, 1) == 1 && path[n] != '\n')

@@ -101,7 +101,7 @@ namespace Forms.Tests
             format.SelectedIndex = (int)TestFormat.TestFormatItem_Verbose;
             Assert.StartsWith("{Courier New}<BOL>[E(45)(Courier New)(#0000FF)]", Capture());
             format.SelectedIndex = (int)TestFormat.TestFormatItem_Binary;
-            Assert.Equal(" \r\n", Capture());
+            Assert.Equal("Edit {text}\r\n", Capture());
 
             string file = Path.Combine(Dir, "out.txt");
             Get<RadioButton>("radioDestFile").Checked = true;

@@ -93,7 +93,11 @@ Public Class FrmVbTxtrTests
         Form.Combo2.Text = "Bmp"
         Assert.Empty(Answer(Sub() Form.But_Recognize.PerformClick()))
         Dim shown As PictureBox = Application.OpenForms("frmResBmp").Controls.OfType(Of PictureBox)().Single()
-        Assert.True(shown.Image.Width > 80)
+        Dim first As Drawing.Image = shown.Image
+        Assert.True(first.Width > 80)
+        Assert.Empty(Answer(Sub() Form.But_Recognize.PerformClick()))
+        Assert.NotSame(first, shown.Image)
+        Assert.Throws(Of ArgumentException)(Function() first.Width)
     End Sub
 
     <Fact>
@@ -115,6 +119,12 @@ Public Class FrmVbTxtrTests
 
         Assert.Empty(Answer(Sub() Form.But_Browse.PerformClick()))
         Assert.Equal(bmp, Form.Text_FileIn.Text)
+        Dim typed As String = Path.Combine(Dir, "b.bmp")
+        Using image As New Drawing.Bitmap(30, 10)
+            image.Save(typed, Drawing.Imaging.ImageFormat.Bmp)
+        End Using
+        Form.Text_FileIn.Text = typed
+        Assert.Equal("Bitmap 30x10 32 bpp" & vbCrLf & vbCrLf, Recognize())
     End Sub
 
     <Fact>
@@ -131,6 +141,7 @@ Public Class FrmVbTxtrTests
     Public Sub ShowsItsMessages()
         Form.Text_AY.Text = "top"
         Assert.Equal({"Non-numeric value top"}, Answer(Sub() Form.But_Recognize.PerformClick()))
+        Assert.False(Form.But_Msg.Visible)
         Form.Option2.Checked = True
         Assert.Equal({"Bitmap file name not specified"}, Answer(Sub() Form.But_Recognize.PerformClick()))
         Window("Desktop")
