@@ -74,11 +74,10 @@ Module ComDlg
 		Dim iPos As Integer
 		Dim iStart As Integer
 		Dim sTmp As String
-		Dim vEmpty As Object
 		
 		iStart = 1
 		
-		If sFilters = vEmpty Then Exit Function
+		If sFilters = "" Then Exit Function
 		
 		Do 
 			iPos = InStr(iStart, sFilters, Chr(0))
@@ -108,17 +107,16 @@ Module ComDlg
 	End Function
 	
 	''' <summary>
-	''' FileName, FileTitle, Filter_Renamed, FilterIndex and Flags are both input and output.
+	''' FileName, FileTitle, Filter, FilterIndex and Flags are both input and output.
 	''' FileName and FileTitle must not exceed 256 characters.
 	''' </summary>
-	Public Function VBGetOpenFileName(ByRef FileName As String, Optional ByRef FileTitle As String = "", Optional ByRef Filter_Renamed As String = "All (*.*)| *.*", Optional ByRef FilterIndex As Integer = 1, Optional ByRef InitDir As String = "", Optional ByRef DlgTitle As String = "", Optional ByRef DefaultExt As String = "", Optional ByRef Owner As Integer = -1, Optional ByRef Flags As Integer = 0) As Boolean
+	Public Function VBGetOpenFileName(ByRef FileName As String, Optional ByRef FileTitle As String = "", Optional ByRef Filter As String = "All (*.*)| *.*", Optional ByRef FilterIndex As Integer = 1, Optional ByRef InitDir As String = "", Optional ByRef DlgTitle As String = "", Optional ByRef DefaultExt As String = "", Optional ByRef Owner As Integer = -1, Optional ByRef Flags As Integer = 0) As Boolean
 		
 		Dim ofn As OPENFILENAME
 		
 		Dim sKey As String
 		Dim sTmp As String
 		Dim I As Short
-		Dim b As Object
 		
 		' The dialog checks this size against the structure layout it expects.
 		ofn.lStructSize = System.Runtime.InteropServices.Marshal.SizeOf(ofn)
@@ -137,9 +135,9 @@ Module ComDlg
 		ofn.lpstrTitle = DlgTitle
 		
 		'Filters
-		For I = 1 To Len(Filter_Renamed)
+		For I = 1 To Len(Filter)
 			
-			sKey = Mid(Filter_Renamed, I, 1)
+			sKey = Mid(Filter, I, 1)
 			
 			' Both "|" and ":" become separators, so descriptions cannot contain a colon.
 			If sKey = "|" Or sKey = ":" Then
@@ -179,27 +177,20 @@ Module ComDlg
 			Flags = ofn.nFlags
 			FilterIndex = ofn.nFilterIndex
 			
-			Filter_Renamed = FilterLookup(ofn.lpstrFilter, FilterIndex)
-			
-			If (ofn.nFlags And EOpenFile.OFN_READONLY) Then
-				
-				b = True
-				
-			End If
+			Filter = FilterLookup(ofn.lpstrFilter, FilterIndex)
 			
 		Else
 			
 			VBGetOpenFileName = False
 			
-			' b is Nothing here, so on cancel or failure the strings become Nothing and
-			' FilterIndex becomes -1.
-			FileName = b
-			FileTitle = b
+			' On cancel or failure the strings become Nothing and FilterIndex becomes -1.
+			FileName = Nothing
+			FileTitle = Nothing
 			
 			Flags = 0
 			FilterIndex = -1
 			
-			Filter_Renamed = b
+			Filter = Nothing
 			
 		End If
 		

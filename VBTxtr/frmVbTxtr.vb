@@ -42,9 +42,9 @@ Friend Class frmVbTxtr
 	'=========================================================================
 	Private Sub But_Browse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles But_Browse.Click
 		Dim OldImage As System.Drawing.Image
-		On Error GoTo error_Renamed
+		On Error GoTo ErrHandler
 
-		If ComDlg.VBGetOpenFileName(BitmapFileName, "", "Bitmap Files (*.bmp)|*.bmp|All (*.*)|*.*||", 1, "", "Open bitmap file", "bmp", -1, 528384) Then
+		If ComDlg.VBGetOpenFileName(BitmapFileName, "", "Bitmap Files (*.bmp)|*.bmp|All (*.*)|*.*||", 1, "", "Open bitmap file", "bmp", -1, EOpenFile.OFN_EXPLORER Or EOpenFile.OFN_FILEMUSTEXIST) Then
 			' The image is read from a copy in memory, so the bitmap file is not kept open; the
 			' image it replaces is disposed.
 			OldImage = frmSrcBmp.Picture1.Image
@@ -55,7 +55,7 @@ Friend Class frmVbTxtr
 			frmSrcBmp.Show()
 		End If
 		Exit Sub
-error_Renamed: 
+ErrHandler:
         ShowError()
 	End Sub
 
@@ -195,11 +195,11 @@ ErrHandler:
     '=========================================================================
     Private Function GetTextType() As Integer
         ' With no item selected, the result stays at 0 (Text). Form load selects index 0.
-        If Combo2.SelectedIndex = 0 Then GetTextType = 0 ' Text
-        If Combo2.SelectedIndex = 1 Then GetTextType = 1 ' Rtf
-        If Combo2.SelectedIndex = 2 Then GetTextType = 2 ' Verbose
-        If Combo2.SelectedIndex = 3 Then GetTextType = 3 ' Binary
-        If Combo2.SelectedIndex = 4 Then GetTextType = 4 ' Bmp
+        If Combo2.SelectedIndex = 0 Then GetTextType = dfText
+        If Combo2.SelectedIndex = 1 Then GetTextType = dfRtf
+        If Combo2.SelectedIndex = 2 Then GetTextType = dfVerbose
+        If Combo2.SelectedIndex = 3 Then GetTextType = dfBinary
+        If Combo2.SelectedIndex = 4 Then GetTextType = dfBmp
     End Function
 
     '=========================================================================
@@ -208,18 +208,18 @@ ErrHandler:
     Private Function GetRcgnParams() As Integer
         Dim flags As Integer
         flags = 0 '  Initialize your flags to 0 first
-        ' Each check box adds one bit, from 256 (bit 8) to 16384 (bit 14). For example, Bol plus
-        ' Space gives 256 Or 1024 = 1280.
-        If Check_Bol.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or 256 '  Search for a BOL
-        If Check_Eol.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or 512 '  Search for a EOL
-        If Check_Space.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or 1024 '  Search for a SPACE
-        If Check_Char.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or 2048 '  Search for a CHAR
-        If Check_Font.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or 4096 '  Search for a Font
-        If Check_CharHex.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or 8192 '  Search for a Pattern
-        If Check_CharFont.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or 16384
-        ' In a 32-bit Integer, -32768 is &HFFFF8000. This sets bit 15 and every bit above it, so
-        ' the combined flags value becomes negative.
-        If Check_CharColor.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or -32768
+        ' Each check box adds one bit, from dfBol (bit 8) to dfCharFont (bit 14). For example, Bol
+        ' plus Space gives 256 Or 1024 = 1280.
+        If Check_Bol.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfBol '  Search for a BOL
+        If Check_Eol.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfEol '  Search for a EOL
+        If Check_Space.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfSpace '  Search for a SPACE
+        If Check_Char.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfChar '  Search for a CHAR
+        If Check_Font.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfFont '  Search for a Font
+        If Check_CharHex.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfCharHex '  Search for a Pattern
+        If Check_CharFont.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfCharFont
+        ' dfCharColor is the Short -32768, &HFFFF8000 in a 32-bit Integer. This sets bit 15 and
+        ' every bit above it, so the combined flags value becomes negative.
+        If Check_CharColor.CheckState = System.Windows.Forms.CheckState.Checked Then flags = flags Or dfCharColor
         GetRcgnParams = flags
     End Function
 
@@ -256,7 +256,7 @@ ErrHandler:
 
     Private Sub Recognize(ByRef Source As String)
         '=========================================================================
-        Dim BX, BY, TX, TY As Integer
+        Dim AX, AY, BX, BY As Integer
         Dim cmd As String
         Dim rc As Integer
         Dim OldHWnd As Integer
@@ -349,25 +349,24 @@ ErrHandler:
 
             Case "Rect"
                 'we use rectangle from the text fields
-                If GetInt(Text_AX.Text, BX) Then
+                If GetInt(Text_AX.Text, AX) Then
                     GoTo Done
                 End If
 
-                If GetInt(Text_AY.Text, BY) Then
+                If GetInt(Text_AY.Text, AY) Then
                     GoTo Done
                 End If
 
-                If GetInt(Text_BX.Text, TX) Then
+                If GetInt(Text_BX.Text, BX) Then
                     GoTo Done
                 End If
 
-                If GetInt(Text_BY.Text, TY) Then
+                If GetInt(Text_BY.Text, BY) Then
                     GoTo Done
                 End If
 
-                ' BX and BY hold the AX/AY corner, and TX and TY hold the BX/BY corner. With the
-                ' defaults the call is ReadScreen(0, 0, 400, 200).
-                TxtrCtl1.ReadScreen(BX, BY, TX, TY)
+                ' With the defaults the call is ReadScreen(0, 0, 400, 200).
+                TxtrCtl1.ReadScreen(AX, AY, BX, BY)
 
         End Select
 
@@ -382,9 +381,8 @@ ErrHandler:
                     'result in a memory
                     'Save result to temporary file
                     FileOpen(1, TmpFileName, OpenMode.Output, OpenAccess.Write)
-                    ' Left of the full length is the whole text. PrintLine adds a line break, and
-                    ' output mode overwrites the earlier temp file.
-                    PrintLine(1, Strings.Left(TxtrCtl1.Text, Len(TxtrCtl1.Text)))
+                    ' PrintLine adds a line break, and output mode overwrites the earlier temp file.
+                    PrintLine(1, TxtrCtl1.Text)
                     FileClose(1)
                     ' The quotes keep a path containing spaces as a single argument.
                     cmd = "write.exe """ & TmpFileName & """"
