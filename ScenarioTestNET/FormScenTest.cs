@@ -191,8 +191,7 @@ namespace ScenarioTestNET
 			// are read.
 			if (scen.Status != 0)
 			{
-				string error = "Scenario execution error: " + scen.Status.ToString();
-				textResults.Text = error;
+				textResults.Text = "Scenario execution error: " + scen.Status.ToString();
 				return;
 			}
 			// A multiline TextBox breaks lines only on "\r\n", so every line ends with it.

@@ -1122,8 +1122,8 @@ public class FormTextractTest : System.Windows.Forms.Form
                 break;
             case NetTextractItemType.NetTextractItemType_EOL:
                 // Each EOL item is written as CR LF, bytes 13 and 10.
-                file.WriteByte((byte)13);
-                file.WriteByte((byte)10);
+                file.WriteByte(13);
+                file.WriteByte(10);
                 break;
             }
         }

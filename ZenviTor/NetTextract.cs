@@ -111,7 +111,7 @@ namespace ZenviTor
                 t->ScrollableShortMode = false; //Supress long mode 
                 t->BmpFile = null;
 
-                src = (TextractSource*)t;
+                src = t;
                 // The record is a single source with no chained successor.
                 src->Next = null;
             }
